@@ -5,6 +5,7 @@ Imports System.Net.Mail
 ''' </summary>
 Module modActions
     Dim OutPut As String = ""
+    Public OutPutFileName As String = ""
     Public Sub FinishRecording()
         ' A preset action in Arguments(1) skips the chooser dialog; an empty one lets the user
         ' pick.
@@ -188,7 +189,7 @@ Module modActions
         Try
             Dim file As System.IO.FileStream = _
              New System.IO.FileStream(Environment.ExpandEnvironmentVariables(FileName), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
-            Dim file_buffer(file.Length) As Byte
+            Dim file_buffer(file.Length - 1) As Byte
             file.Read(file_buffer, 0, file_buffer.Length)
             file.Close()
             ' The zip goes beside the source with the same base name, replacing any existing zip.

@@ -1,0 +1,84 @@
+Imports System.IO
+Imports System.IO.Compression
+''' <summary>
+''' The recorder's jobs through its own code. The report is built once per run (modActions keeps
+''' it), so every test works on the same two frames.
+''' </summary>
+Module RecorderTests
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "lsrtests" & Process.GetCurrentProcess.Id)
+
+    Private Sub Preset(ByVal ParamArray slots() As String)
+        For i As Integer = 0 To Arguments.Length - 1
+            Arguments(i) = If(i < slots.Length, slots(i), "")
+        Next
+        If Arguments(11) = "" Then Arguments(11) = "False"
+    End Sub
+
+    Private Function Solid(ByVal c As Color) As Bitmap
+        Dim bmp As New Bitmap(1600, 900)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(c)
+        End Using
+        Return bmp
+    End Function
+
+    Public Sub CaptureEqualToLastFrameAddsNone()
+        IntiEmbeddedDllHandler()
+        Directory.CreateDirectory(Dir)
+        Dim recorder As New MainForm
+        recorder.AddFrame(Solid(Color.Red))
+        recorder.AddFrame(Solid(Color.Red))
+        recorder.AddFrame(Nothing)
+        Check(Frames.Count = 1, "an equal capture and no capture add no frame")
+        recorder.AddFrame(Solid(Color.Blue))
+        Check(Frames.Count = 2, "a new capture adds a frame")
+        Using pic As Image = Image.FromStream(New MemoryStream(Frames(1).Image))
+            Check(pic.Width = 1024 AndAlso pic.Height = 576, "the frame is resized to 1024 wide: " & pic.Size.ToString)
+        End Using
+    End Sub
+
+    Public Sub ReportHoldsBothPicturesInOrder()
+        Dim report As String = GenerateReport(Frames)
+        Check(report.Contains("multipart/related"), "an MHTML document")
+        Dim first As Integer = report.IndexOf(Convert.ToBase64String(Frames(0).Image, Base64FormattingOptions.InsertLineBreaks))
+        Dim second As Integer = report.IndexOf(Convert.ToBase64String(Frames(1).Image, Base64FormattingOptions.InsertLineBreaks))
+        Check(first > 0 AndAlso second > first, "both pictures, in order")
+        Check(report.IndexOf("Step 1:") < report.IndexOf("Step 2:") AndAlso report.Contains("<img src=""file:///step2.jpg"">"), "the page lists the steps")
+    End Sub
+
+    Public Sub PresetSaveWritesTheReportWithoutTheChooser()
+        Preset("LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.txt"))
+        FinishRecording()
+        Check(OutPutFileName.Replace("\", "/") = Path.Combine(Dir, "steps.mht"), "the .mht extension is forced: " & OutPutFileName)
+        Check(File.ReadAllText(OutPutFileName) = GenerateReport(Frames), "the saved file is the report")
+    End Sub
+
+    Public Sub PresetSaveZippedHoldsTheReport()
+        Preset("LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.mht"), "", "", "True")
+        FinishRecording()
+        Check(OutPutFileName.Replace("\", "/") = Path.Combine(Dir, "steps.zip"), "the archive is written: " & OutPutFileName)
+        Using zip As ZipArchive = Compression.ZipFile.OpenRead(OutPutFileName), reader As New StreamReader(zip.GetEntry("Steps.mht").Open())
+            Check(reader.ReadToEnd() = GenerateReport(Frames), "the archive holds the report, byte for byte")
+        End Using
+    End Sub
+
+    Public Sub EmailOverSmtpCarriesTheReport()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Try
+            Threading.Thread.Sleep(1500)
+            Preset("LSR.exe", "email", "", "help@example.org", "Steps", "See the steps", "", "", "", "", "", "False", "", "127.0.0.1:" & port, "user@example.org")
+            FinishRecording()
+        Finally
+            Threading.Thread.Sleep(500)
+            server.Kill()
+        End Try
+        Dim mail As String = server.StandardOutput.ReadToEnd()
+        Check(mail.Contains("To: help@example.org") AndAlso mail.Contains("Subject: Steps"), "the mail reaches the server")
+        Check(mail.Contains("filename=Steps.mht"), "the report is attached")
+        Check(Not File.Exists(Path.Combine(Environment.GetEnvironmentVariable("Temp"), "Steps.mht")), "the temp report is removed")
+    End Sub
+End Module

@@ -1,0 +1,30 @@
+Imports System.Reflection
+''' <summary>
+''' Runs every public Sub of the modules whose names end in "Tests", in order, and closes with
+''' "N passed, N failed".
+''' </summary>
+Module Runner
+    <STAThread()> _
+    Function Main() As Integer
+        Dim passed, failed As Integer
+        For Each t As Type In GetType(Runner).Assembly.GetTypes()
+            If Not t.Name.EndsWith("Tests") Then Continue For
+            For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly)
+                Try
+                    m.Invoke(Nothing, Nothing)
+                    passed += 1
+                    Console.WriteLine("ok   " & t.Name & "." & m.Name)
+                Catch ex As TargetInvocationException
+                    failed += 1
+                    Console.WriteLine("FAIL " & t.Name & "." & m.Name & ": " & ex.InnerException.ToString)
+                End Try
+            Next
+        Next
+        Console.WriteLine(passed & " passed, " & failed & " failed")
+        Return If(failed = 0, 0, 1)
+    End Function
+
+    Sub Check(ByVal condition As Boolean, ByVal what As String)
+        If Not condition Then Throw New Exception("check failed: " & what)
+    End Sub
+End Module
