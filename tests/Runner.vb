@@ -7,20 +7,22 @@ Module Runner
     <STAThread()> _
     Function Main() As Integer
         Dim passed, failed As Integer
+        ' Kept before any test redirects Console.Out.
+        Dim stdout As IO.TextWriter = Console.Out
         For Each t As Type In GetType(Runner).Assembly.GetTypes()
             If Not t.Name.EndsWith("Tests") Then Continue For
             For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Static Or BindingFlags.DeclaredOnly)
                 Try
                     m.Invoke(Nothing, Nothing)
                     passed += 1
-                    Console.WriteLine("ok   " & t.Name & "." & m.Name)
+                    stdout.WriteLine("ok   " & t.Name & "." & m.Name)
                 Catch ex As TargetInvocationException
                     failed += 1
-                    Console.WriteLine("FAIL " & t.Name & "." & m.Name & ": " & ex.InnerException.ToString)
+                    stdout.WriteLine("FAIL " & t.Name & "." & m.Name & ": " & ex.InnerException.ToString)
                 End Try
             Next
         Next
-        Console.WriteLine(passed & " passed, " & failed & " failed")
+        stdout.WriteLine(passed & " passed, " & failed & " failed")
         Return If(failed = 0, 0, 1)
     End Function
 

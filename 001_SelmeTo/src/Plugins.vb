@@ -95,7 +95,7 @@ Class clsTrayhost
         Dim Result As Object
         Result = Nothing
         Try
-            RLTSVC.MessageFromTray(ConsoleNumber, CommandNumber, Param)
+            Result = RLTSVC.MessageFromTray(ConsoleNumber, CommandNumber, Param)
         Catch ex As Exception
             LogError.LogEvent("Plugin Call Service Error:" & ex.Message, False)
         End Try

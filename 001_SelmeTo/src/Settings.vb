@@ -236,12 +236,12 @@ Module Settings
     End Function
     ''' <summary>
     ''' The flag is carried inside the string itself. Int(NOVNC) turns True into -1, so the path
-    ''' ends in ":NoVNC:-1", or ":NoVNC:0" for False. LoadSettings reads it back with CBool, which
+    ''' ends in ":NOVNC:-1", or ":NOVNC:0" for False. LoadSettings reads it back with CBool, which
     ''' treats -1 as True.
     ''' </summary>
     Public Sub SaveSettings()
         Try
-            modRegistry.RegWrite("HKLU\Software\" & MainRegkey & "\" & LTServiceName.Substring(2) & ":NoVNC:" & CStr(Int(NOVNC)), 0)
+            modRegistry.RegWrite("HKLU\Software\" & MainRegkey & "\" & LTServiceName.Substring(2) & ":NOVNC:" & CStr(Int(NOVNC)), 0)
         Catch ex As Exception
             LogError.LogEvent("Settings " & ex.Message & ex.StackTrace, False)
         End Try

@@ -1,0 +1,29 @@
+''' <summary>
+''' The colours that LTRichTextBox writes in.
+''' </summary>
+Public Enum RtfColorCodes
+    Black
+    White
+End Enum
+
+''' <summary>
+''' The chat's conversation: appends plain text in its TextColor on its HiglightColor, and the
+''' rich text that the input control sends.
+''' </summary>
+Public Class LTRichTextBox
+    Inherits RichTextBox
+    Public Property TextColor() As RtfColorCodes = RtfColorCodes.Black
+    Public Property HiglightColor() As RtfColorCodes = RtfColorCodes.White
+
+    Public Sub AppendTextAsRtf(ByVal Text As String)
+        [Select](TextLength, 0)
+        SelectionColor = Color.FromName(TextColor.ToString)
+        SelectionBackColor = Color.FromName(HiglightColor.ToString)
+        SelectedText = Text
+    End Sub
+
+    Public Sub AppendRtf(ByVal Text As String)
+        [Select](TextLength, 0)
+        SelectedRtf = Text
+    End Sub
+End Class
