@@ -25,5 +25,8 @@ Public Class LTRichTextBox
     Public Sub AppendRtf(ByVal Text As String)
         [Select](TextLength, 0)
         SelectedRtf = Text
+        ' Each message stands on its own line, also where the inserted rich text drops its last
+        ' paragraph mark.
+        If Not Me.Text.EndsWith(vbLf) Then AppendText(vbLf)
     End Sub
 End Class

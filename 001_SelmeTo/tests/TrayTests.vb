@@ -57,8 +57,12 @@ Module TrayTests
         If File.Exists(Log) Then File.Delete(Log)
 
         StartTray()
+        ' The machine's registry is left as it was found.
         Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\EvvaLin\Service", True)
             key.DeleteValue("TrayPort")
+            For Each name As String In {"ShowCustom", "CustomURL", "NoExit"}
+                key.OpenSubKey("Settings", True).DeleteValue(name)
+            Next
         End Using
         Check(CMENU = "Help" AndAlso CURL = "help.html", "ShowCustom's menu|url: " & CMENU & " " & CURL)
         Dim items As String = String.Join(",", From item As ToolStripItem In TrayIcon.ContextMenuStrip.Items Select item.Name)

@@ -8,7 +8,7 @@ Public Class frmActionChooser
     Public Sub New()
         Text = "Recorded Steps"
         FormBorderStyle = FormBorderStyle.FixedDialog
-        StartPosition = FormStartPosition.CenterParent
+        StartPosition = FormStartPosition.CenterScreen
         ClientSize = New Size(340, 36)
         Dim pnl As New FlowLayoutPanel With {.Dock = DockStyle.Fill}
         For Each name As String In New String() {"Preview", "Save", "Email", "Exit"}

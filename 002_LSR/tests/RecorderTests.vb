@@ -5,7 +5,7 @@ Imports System.IO.Compression
 ''' it), so every test works on the same two frames.
 ''' </summary>
 Module RecorderTests
-    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "lsrtests" & Process.GetCurrentProcess.Id)
+    Private ReadOnly Dir As String = Path.Combine(Environment.GetEnvironmentVariable("Temp"), "lsrtests")
 
     Private Sub Preset(ByVal ParamArray slots() As String)
         For i As Integer = 0 To Arguments.Length - 1
@@ -43,7 +43,7 @@ Module RecorderTests
         Dim first As Integer = report.IndexOf(Convert.ToBase64String(Frames(0).Image, Base64FormattingOptions.InsertLineBreaks))
         Dim second As Integer = report.IndexOf(Convert.ToBase64String(Frames(1).Image, Base64FormattingOptions.InsertLineBreaks))
         Check(first > 0 AndAlso second > first, "both pictures, in order")
-        Check(report.IndexOf("Step 1:") < report.IndexOf("Step 2:") AndAlso report.Contains("<img src=""file:///step2.jpg"">"), "the page lists the steps")
+        Check(report.IndexOf("Step 1:") < report.IndexOf("Step 2:") AndAlso report.Contains("<img src=""cid:step2.jpg"">"), "the page lists the steps")
     End Sub
 
     Public Sub PresetSaveWritesTheReportWithoutTheChooser()
