@@ -149,7 +149,7 @@ Module TrayTests
         Menu("Messages and Tickets")
         Dim shown As ucMessage = frmMSG.pnlMessage.Controls(0)
         Dim respond As Button = Find(Of Button)(shown).Single(Function(b) b.Text = "Respond")
-        Check(Not respond.Enabled, "Respond waits for the answers")
+        Check(Not respond.Enabled AndAlso Not frmMSG.btnDeleteMessage.Enabled, "Respond waits for the answers, and questions may not be deleted")
         Find(Of TextBox)(shown)(0).Text = "Ann"
         Check(Not respond.Enabled, "one answer is not all")
         Find(Of RadioButton)(shown).Single(Function(r) r.Text = "No").Checked = True
@@ -157,6 +157,9 @@ Module TrayTests
         respond.PerformClick()
         Dim response As String = File.ReadAllText(Path.Combine(Mail, "Responses", "7.xml"))
         Check(Not File.Exists(Path.Combine(Mail, "Inbox", "7.xml")) AndAlso response.Contains("<Answer>Ann</Answer>") AndAlso response.Contains("<Answer>No</Answer>"), response)
+        frmMSG.treeFolders.SelectedNode = frmMSG.treeFolders.Nodes(0).Nodes(1)
+        Dim answered As ucMessage = frmMSG.pnlMessage.Controls(0)
+        Check(Find(Of TextBox)(answered)(0).Text = "Ann" AndAlso Not Find(Of TextBox)(answered)(0).Enabled, "a response shows its answers read-only")
     End Sub
 
     Public Sub DeletedMessageLeavesTheInbox()
@@ -178,5 +181,14 @@ Module TrayTests
         Dim row As ListViewItem = frmMSG.lstMessages.Items(0)
         Check(row.SubItems(3).Text = "In Progress" AndAlso row.SubItems(2).Text = "Printer fixed", "the columns: " & row.SubItems(3).Text & " " & row.SubItems(2).Text)
         Check(File.ReadAllText(ticketFile).Contains("<Text>Thanks</Text>"), "the comment is kept")
+        File.Delete(ticketFile)
+        frmMSG.btnUpdateStatus.PerformClick()
+        Check(row.SubItems(3).Text = "In Progress" AndAlso frmMSG.lstMessages.Items.Count = 1, "a ticket the service no longer has changes nothing")
+    End Sub
+
+    Public Sub ScreenCaptureDoesNothingOffWindows()
+        Check(Not ModCompatiblity.CompatOS(modEnums.Compatiblity.WinNT) AndAlso ModCompatiblity.CompatOS(modEnums.Compatiblity.LINUX) = False, "Linux is no Windows")
+        CaptureScreen("9")
+        Check(Not File.Exists(SystemCmds.ExpandEnvironment(Settings.SystemSettings(6).ToString & "\ltss-9.jpg")), "no capture file")
     End Sub
 End Module
