@@ -28,5 +28,8 @@ Public Class LTRichTextBox
         ' Each message stands on its own line, also where the inserted rich text drops its last
         ' paragraph mark.
         If Not Me.Text.EndsWith(vbLf) Then AppendText(vbLf)
+        ' Reloading the whole text lays the inserted rich text out again; Mono draws it out of
+        ' place otherwise.
+        Rtf = Rtf
     End Sub
 End Class
