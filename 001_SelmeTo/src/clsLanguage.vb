@@ -22,7 +22,8 @@ Public Class clsLanguage
             Dim file As String = IO.Path.Combine(Application.StartupPath, "Language." & value.Name & ".txt")
             If IO.File.Exists(file) Then
                 For Each line As String In IO.File.ReadAllLines(file)
-                    If line.IndexOf("="c) > 0 Then Translations(line.Substring(0, line.IndexOf("="c))) = line.Substring(line.IndexOf("="c) + 1)
+                    Dim equals As Integer = line.IndexOf("="c)
+                    If equals > 0 Then Translations(line.Substring(0, equals)) = line.Substring(equals + 1)
                 Next
             End If
             RaiseEvent CultureInfoChanged()

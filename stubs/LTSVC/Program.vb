@@ -17,8 +17,9 @@ Module Program
         props("port") = port
         props("bindTo") = "127.0.0.1"
         ChannelServices.RegisterChannel(New TcpServerChannel(props, Nothing), False)
-        RemotingServices.Marshal(New LTSVC.Common.TrayService, "TrayService")
-        Console.WriteLine("Service stand-in listening on 127.0.0.1:" & port & "; mailbox " & New LTSVC.Common.TrayService().MailRoot)
+        Dim service As New LTSVC.Common.TrayService
+        RemotingServices.Marshal(service, "TrayService")
+        Console.WriteLine("Service stand-in listening on 127.0.0.1:" & port & "; mailbox " & service.MailRoot)
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
 End Module
