@@ -52,7 +52,8 @@ Module ModMain
         TrayPlugins = New clsPlugin
         TrayPlugins.Initialize()
         Dim menu As New ContextMenuStrip
-        Dim items As New List(Of String) From {"New Service Ticket", "Messages and Tickets", "Chat"}
+        Dim items As New List(Of String) From {"Messages and Tickets", "Chat"}
+        If CInt(SystemSettings(PARAMETER.USERSUBMITALLOWED)) = 1 Then items.Insert(0, "New Service Ticket")
         If CBool(SystemSettings(23)) AndAlso CMENU <> "" Then items.Add(CMENU)
         If Not CBool(SystemSettings(46)) Then items.Add("Exit")
         For Each item As String In items
@@ -66,7 +67,7 @@ Module ModMain
     ''' </summary>
     Public Sub DoCustomCommand(ByVal sender As Object, ByVal e As EventArgs)
         Select Case CType(sender, ToolStripItem).Name
-            Case "New Service Ticket"
+            Case "New Service Ticket", "NewTicketToolStripMenuItem"
                 Using frm As New Report
                     If frm.ShowDialog() = DialogResult.OK Then SendTicket(frm)
                 End Using

@@ -9,7 +9,7 @@ Public Class frmInbox
             Me.Icon = Icon.FromHandle(My.Resources.Message.GetHicon())
             treeFolders.ExpandAll()
             If CInt(Settings.SystemSettings(PARAMETER.USERSUBMITALLOWED)) <> 1 Then
-                cmsTickets.Items.RemoveAt(1)
+                cmsTickets.Items.RemoveAt(3)
             End If
             ' Setting SelectedNode raises AfterSelect at once, which fills lstMessages, so the
             ' count below reflects the Inbox folder.
@@ -221,8 +221,8 @@ Public Class frmInbox
     End Sub
 
     Private Sub btnNewTicket_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewTicket.Click
-        ' This item has the same name and text as the context menu entry, so the toolbar button
-        ' takes the same DoCustomCommand path.
+        ' DoCustomCommand knows this item's name as well as the context menu entry's, so the
+        ' toolbar button takes the same path.
         Dim tool As New ToolStripMenuItem("New Service Ticket", Nothing, Nothing, "New Service Ticket")
         DoCustomCommand(tool, e)
         tool = Nothing

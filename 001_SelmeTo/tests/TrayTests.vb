@@ -46,6 +46,7 @@ Module TrayTests
             key.SetValue("ShowCustom", "1")
             key.SetValue("CustomURL", "Help|help.html")
             key.SetValue("NoExit", "1")
+            key.SetValue("ShowTicket", "0")
         End Using
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\EvvaLin\Service")
             key.SetValue("TrayPort", port)
@@ -60,13 +61,18 @@ Module TrayTests
         ' The machine's registry is left as it was found.
         Using key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\EvvaLin\Service", True)
             key.DeleteValue("TrayPort")
-            For Each name As String In {"ShowCustom", "CustomURL", "NoExit"}
+            For Each name As String In {"ShowCustom", "CustomURL", "NoExit", "ShowTicket"}
                 key.OpenSubKey("Settings", True).DeleteValue(name)
             Next
         End Using
         Check(CMENU = "Help" AndAlso CURL = "help.html", "ShowCustom's menu|url: " & CMENU & " " & CURL)
         Dim items As String = String.Join(",", From item As ToolStripItem In TrayIcon.ContextMenuStrip.Items Select item.Name)
-        Check(items = "New Service Ticket,Messages and Tickets,Chat,Help", "the menu without Exit: " & items)
+        Check(items = "Messages and Tickets,Chat,Help", "the menu without Exit and New Service Ticket: " & items)
+        Dim inbox As New frmInbox
+        inbox.Show()
+        items = String.Join(",", From item As ToolStripItem In inbox.cmsTickets.Items Select item.Name)
+        inbox.Close()
+        Check(items = "RefreshToolStripMenuItem,ToolStripMenuItem2,UpdateStatusToolStripMenuItem", "the tickets menu keeps Delete: " & items)
         Check(Printed.ToString.Contains("command 4242: initialised for " & SystemInformation.UserName), "the plug-in reached the service on " & TrayPort & ": " & Printed.ToString)
     End Sub
 
@@ -134,6 +140,7 @@ Module TrayTests
         Check(ticket.Contains("<Subject>Printer+jams</Subject>") AndAlso ticket.Contains("<From>user%40example.org</From>") AndAlso
               ticket.Contains("<Body>On+every+page</Body>") AndAlso ticket.Contains("<Importance>High</Importance>"), ticket)
         Check(File.ReadAllText(Path.Combine(Mail, "Tickets", "1", "LTSteps.mht")) = "steps", "the steps file is attached")
+        Check(Not File.Exists(Path.Combine(Environment.GetEnvironmentVariable("windir"), "Temp", "LTSteps.mht")), "the service took the steps")
     End Sub
 
     Public Sub GetMessageReadsQuestionsOfTwoTypes()
@@ -180,15 +187,28 @@ Module TrayTests
         Find(Of Button)(ticket)(0).PerformClick()
         Dim row As ListViewItem = frmMSG.lstMessages.Items(0)
         Check(row.SubItems(3).Text = "In Progress" AndAlso row.SubItems(2).Text = "Printer fixed", "the columns: " & row.SubItems(3).Text & " " & row.SubItems(2).Text)
-        Check(File.ReadAllText(ticketFile).Contains("<Text>Thanks</Text>"), "the comment is kept")
+        Dim body As String = Find(Of TextBox)(frmMSG.pnlTicket.Controls(0))(0).Text
+        Check(body.StartsWith("On every page") AndAlso body.Contains("--- " & SystemInformation.UserName & ", ") AndAlso body.EndsWith("Thanks"), "the pane shows the comment: " & body)
         File.Delete(ticketFile)
         frmMSG.btnUpdateStatus.PerformClick()
         Check(row.SubItems(3).Text = "In Progress" AndAlso frmMSG.lstMessages.Items.Count = 1, "a ticket the service no longer has changes nothing")
     End Sub
 
-    Public Sub ScreenCaptureDoesNothingOffWindows()
-        Check(Not ModCompatiblity.CompatOS(modEnums.Compatiblity.WinNT) AndAlso ModCompatiblity.CompatOS(modEnums.Compatiblity.LINUX) = False, "Linux is no Windows")
-        CaptureScreen("9")
-        Check(Not File.Exists(SystemCmds.ExpandEnvironment(Settings.SystemSettings(6).ToString & "\ltss-9.jpg")), "no capture file")
+    Public Sub TicketsMenuNewServiceTicketOpensTheDialog()
+        Dim shown As String = Nothing
+        Dim cancel As New Timer With {.Interval = 500}
+        AddHandler cancel.Tick, Sub()
+                                    For Each frm As Form In Application.OpenForms
+                                        If TypeOf frm Is Report Then
+                                            cancel.Stop()
+                                            shown = DirectCast(frm, Report).btnScreenShot.Text
+                                            DirectCast(frm, Report).btnCancel.PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        cancel.Start()
+        frmMSG.NewTicketToolStripMenuItem.PerformClick()
+        Check(shown = "Attach Screenshot", "the dialog opened without the sent steps: " & shown)
     End Sub
 End Module

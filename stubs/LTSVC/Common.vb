@@ -62,7 +62,7 @@ Namespace Common
                 Case CMD.TICKET_SUBMIT
                     Return SubmitTicket(Params)
                 Case Else
-                    Console.WriteLine("Console " & ConsoleNumber & " command " & Command & ": " & If(TypeOf Params Is String(), String.Join(", ", Params), Convert.ToString(Params)))
+                    Console.WriteLine("Console " & ConsoleNumber & " command " & Command & ": " & If(TypeOf Params Is String(), String.Join(", ", CType(Params, String())), Convert.ToString(Params)))
             End Select
             Return Nothing
         End Function
@@ -94,23 +94,22 @@ Namespace Common
             Return "OK"
         End Function
 
-        ''' <summary>Slot 0 the ticket ID, 1 the escaped comment, 2 the escaped user.</summary>
+        ''' <summary>Slot 0 the ticket ID, 1 the escaped comment, added to the Body under who wrote it and when, 2 the escaped user.</summary>
         Private Function TicketUpdate(ByVal args() As String) As String
             Dim file As String = FindById("Tickets", args(0))
             If file Is Nothing Then Return "ERROR"
             Dim doc As New XmlDocument
             doc.Load(file)
             If args(1) <> "" Then
-                Dim comment As XmlElement = doc.DocumentElement.AppendChild(doc.CreateElement("Comment"))
-                SetText(comment, "From", WebUtility.UrlEncode(Uri.UnescapeDataString(args(2))))
-                SetText(comment, "Received", Now.ToFileTime.ToString)
-                SetText(comment, "Text", WebUtility.UrlEncode(Uri.UnescapeDataString(args(1))))
+                Dim body As String = WebUtility.UrlDecode(doc.DocumentElement("Body").InnerText) & vbCrLf & vbCrLf & "--- " &
+                    Uri.UnescapeDataString(args(2)) & ", " & Now.ToString & vbCrLf & Uri.UnescapeDataString(args(1))
+                SetText(doc.DocumentElement, "Body", WebUtility.UrlEncode(body))
                 doc.Save(file)
             End If
             Return WebUtility.UrlEncode(doc.DocumentElement("Status").InnerText) & "<DIL>" & doc.DocumentElement("Subject").InnerText
         End Function
 
-        ''' <summary>Slot 0 the subject, 1 the body, 2 From, 3 CC, 4 the importance, 5 the attachment's path or "".</summary>
+        ''' <summary>Slot 0 the subject, 1 the body, 2 From, 3 CC, 4 the importance, 5 the path of the attachment, which moves into Tickets\&lt;ID&gt;\, or "".</summary>
         Private Function SubmitTicket(ByVal args() As String) As String
             Dim folder As String = Path.Combine(MailRoot, "Tickets")
             Directory.CreateDirectory(folder)
@@ -131,7 +130,8 @@ Namespace Common
             SetText(doc.DocumentElement, "Status", "New")
             If args(5) <> "" AndAlso IO.File.Exists(args(5)) Then
                 Directory.CreateDirectory(Path.Combine(folder, id.ToString))
-                IO.File.Copy(args(5), Path.Combine(folder, id.ToString, Path.GetFileName(args(5))), True)
+                IO.File.Delete(Path.Combine(folder, id.ToString, Path.GetFileName(args(5))))
+                IO.File.Move(args(5), Path.Combine(folder, id.ToString, Path.GetFileName(args(5))))
                 SetText(doc.DocumentElement, "Attachment", WebUtility.UrlEncode(Path.GetFileName(args(5))))
             End If
             doc.Save(Path.Combine(folder, id & ".xml"))
