@@ -26,6 +26,14 @@ Module Runner
         Return If(failed = 0, 0, 1)
     End Function
 
+    ''' <summary>A loopback port that no one listens on.</summary>
+    Function FreePort() As Integer
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        FreePort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        listener.Stop()
+    End Function
+
     Sub Check(ByVal condition As Boolean, ByVal what As String)
         If Not condition Then Throw New Exception("check failed: " & what)
     End Sub

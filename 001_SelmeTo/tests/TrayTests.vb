@@ -36,10 +36,7 @@ Module TrayTests
 
     Public Sub StartLoadsSettingsPluginsAndMenu()
         Console.SetOut(Printed)
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
+        Dim port As Integer = FreePort()
         ChannelServices.RegisterChannel(New TcpServerChannel("server", port), False)
         RemotingServices.Marshal(New TrayService, "TrayService")
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\EvvaLin\Service\Settings")

@@ -10,12 +10,15 @@ Module modMain
     Public Sub Main()
         ' SharpZipLib is embedded, so the handler must be in place before ZipFile is reached.
         IntiEmbeddedDllHandler()
-        Dim args() As String = Environment.GetCommandLineArgs()
+        SetArguments(Environment.GetCommandLineArgs())
+        Application.EnableVisualStyles()
+        Application.Run(MainForm)
+    End Sub
+
+    Public Sub SetArguments(ByVal args() As String)
         For i As Integer = 0 To Arguments.Length - 1
             If i < args.Length Then Arguments(i) = args(i) Else Arguments(i) = ""
         Next
         If Arguments(11) = "" Then Arguments(11) = "False"
-        Application.EnableVisualStyles()
-        Application.Run(MainForm)
     End Sub
 End Module

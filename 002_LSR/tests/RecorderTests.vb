@@ -7,13 +7,6 @@ Imports System.IO.Compression
 Module RecorderTests
     Private ReadOnly Dir As String = Path.Combine(Environment.GetEnvironmentVariable("Temp"), "lsrtests")
 
-    Private Sub Preset(ByVal ParamArray slots() As String)
-        For i As Integer = 0 To Arguments.Length - 1
-            Arguments(i) = If(i < slots.Length, slots(i), "")
-        Next
-        If Arguments(11) = "" Then Arguments(11) = "False"
-    End Sub
-
     Private Function Solid(ByVal c As Color) As Bitmap
         Dim bmp As New Bitmap(1600, 900)
         Using g As Graphics = Graphics.FromImage(bmp)
@@ -47,14 +40,14 @@ Module RecorderTests
     End Sub
 
     Public Sub PresetSaveWritesTheReportWithoutTheChooser()
-        Preset("LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.txt"))
+        SetArguments({"LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.txt")})
         FinishRecording()
         Check(OutPutFileName.Replace("\", "/") = Path.Combine(Dir, "steps.mht"), "the .mht extension is forced: " & OutPutFileName)
         Check(File.ReadAllText(OutPutFileName) = GenerateReport(Frames), "the saved file is the report")
     End Sub
 
     Public Sub PresetSaveZippedHoldsTheReport()
-        Preset("LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.mht"), "", "", "True")
+        SetArguments({"LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "steps.mht"), "", "", "True"})
         FinishRecording()
         Check(OutPutFileName.Replace("\", "/") = Path.Combine(Dir, "steps.zip"), "the archive is written: " & OutPutFileName)
         Using zip As ZipArchive = Compression.ZipFile.OpenRead(OutPutFileName), reader As New StreamReader(zip.GetEntry("Steps.mht").Open())
@@ -63,14 +56,11 @@ Module RecorderTests
     End Sub
 
     Public Sub EmailOverSmtpCarriesTheReport()
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
+        Dim port As Integer = FreePort()
         Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:" & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Try
             Threading.Thread.Sleep(1500)
-            Preset("LSR.exe", "email", "", "help@example.org", "Steps", "See the steps", "", "", "", "", "", "False", "", "127.0.0.1:" & port, "user@example.org")
+            SetArguments({"LSR.exe", "email", "", "help@example.org", "Steps", "See the steps", "", "", "", "", "", "False", "", "127.0.0.1:" & port, "user@example.org"})
             FinishRecording()
         Finally
             Threading.Thread.Sleep(500)

@@ -129,9 +129,10 @@ Namespace Common
             SetText(doc.DocumentElement, "Importance", args(4))
             SetText(doc.DocumentElement, "Status", "New")
             If args(5) <> "" AndAlso IO.File.Exists(args(5)) Then
-                Directory.CreateDirectory(Path.Combine(folder, id.ToString))
-                IO.File.Delete(Path.Combine(folder, id.ToString, Path.GetFileName(args(5))))
-                IO.File.Move(args(5), Path.Combine(folder, id.ToString, Path.GetFileName(args(5))))
+                Dim target As String = Path.Combine(folder, id.ToString, Path.GetFileName(args(5)))
+                Directory.CreateDirectory(Path.GetDirectoryName(target))
+                IO.File.Delete(target)
+                IO.File.Move(args(5), target)
                 SetText(doc.DocumentElement, "Attachment", WebUtility.UrlEncode(Path.GetFileName(args(5))))
             End If
             doc.Save(Path.Combine(folder, id & ".xml"))
