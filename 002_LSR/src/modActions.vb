@@ -20,7 +20,7 @@ Module modActions
 
         ' Once the report exists, "preview" becomes "save". A preset "preview" therefore shows the
         ' preview once and then saves, instead of previewing again on every re-entry below.
-        If action = "preview" And OutPut <> "" Then
+        If action.ToLower = "preview" And OutPut <> "" Then
             action = "save"
         End If
 
@@ -87,6 +87,7 @@ Module modActions
             Dim oAttachment As New Attachment(Environment.ExpandEnvironmentVariables(FileName))
             oMessage.Attachments.Add(oAttachment)
             mSMTP.Send(oMessage)
+            oMessage.Dispose()
         Else
             Try
                 Dim EmailApp As Object = Nothing
@@ -121,7 +122,9 @@ Module modActions
                     Dim proc As Process = Process.Start(info)
                 End If
             Catch ex As Exception
-                ' Any failure in the client or link path returns the user to the action choice.
+                ' Any failure in the client or link path returns the user to the action choice,
+                ' also after a preset action, which would otherwise be taken again.
+                Arguments(1) = ""
                 FinishRecording()
             End Try
         End If
@@ -152,7 +155,7 @@ Module modActions
         If Arguments(11) = TRUE Then
             ' Forces a .zip extension on the chosen name. An existing target is deleted first
             ' because File.Copy without overwrite throws when the target exists.
-            FileName = IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)) & "\" & IO.Path.GetFileNameWithoutExtension(FileName) & ".zip"
+            FileName = IO.Path.Combine(IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)), IO.Path.GetFileNameWithoutExtension(FileName) & ".zip")
             If System.IO.File.Exists(FileName) Then
                 System.IO.File.Delete(FileName)
             End If
@@ -172,16 +175,16 @@ Module modActions
         Try
             ' Expands variables and replaces the extension, for example "%Temp%\Steps.zip" becomes
             ' "<temp dir>\Steps.mht".
-            FileName = IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)) & "\" & IO.Path.GetFileNameWithoutExtension(Environment.ExpandEnvironmentVariables(FileName)) & ".mht"
+            FileName = IO.Path.Combine(IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)), IO.Path.GetFileNameWithoutExtension(Environment.ExpandEnvironmentVariables(FileName)) & ".mht")
             ' False overwrites any existing file.
             Dim objSWrite As New IO.StreamWriter(FileName, False)
             objSWrite.Write(report)
             objSWrite.Close()
             objSWrite.Dispose()
         Catch ex As Exception
-
+            ' A failed write is passed on, so no caller goes on with a missing file.
+            Throw
         End Try
-        ' The path is returned even if writing failed, since errors are swallowed.
         Return FileName
     End Function
 
@@ -193,7 +196,6 @@ Module modActions
             file.Read(file_buffer, 0, file_buffer.Length)
             file.Close()
             ' The zip goes beside the source with the same base name, replacing any existing zip.
-            ' Errors are swallowed and this path is still returned.
             FileName = IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)) & "\" & IO.Path.GetFileNameWithoutExtension(FileName) & ".zip"
             If System.IO.File.Exists(FileName) Then
                 System.IO.File.Delete(FileName)
@@ -211,7 +213,7 @@ Module modActions
             zip_file_data.Finish()
             zip_file_data.Close()
         Catch ex As Exception
-
+            Throw
         End Try
         Return FileName
     End Function

@@ -24,6 +24,8 @@ Module modEmbeddedDLLs
             Return System.Reflection.Assembly.Load(arrAssembly)
         Catch ex As Exception
             Return Nothing
+        Finally
+            If str IsNot Nothing Then str.Dispose()
         End Try
     End Function
 

@@ -44,6 +44,20 @@ Module RecorderTests
         FinishRecording()
         Check(OutPutFileName.Replace("\", "/") = Path.Combine(Dir, "steps.mht"), "the .mht extension is forced: " & OutPutFileName)
         Check(File.ReadAllText(OutPutFileName) = GenerateReport(Frames), "the saved file is the report")
+        ' A name without a folder stays in the current one, and a capitalized Preview saves once
+        ' the report exists.
+        Environment.CurrentDirectory = Dir
+        SetArguments({"LSR.exe", "Preview", "", "", "", "", "", "", "nofolder.mht"})
+        FinishRecording()
+        Check(File.Exists(Path.Combine(Dir, "nofolder.mht")), "saved in the current folder: " & OutPutFileName)
+        SetArguments({"LSR.exe", "save", "", "", "", "", "", "", Path.Combine(Dir, "missing", "steps.mht")})
+        Dim failed As Boolean
+        Try
+            FinishRecording()
+        Catch ex As IOException
+            failed = True
+        End Try
+        Check(failed AndAlso OutPutFileName = "nofolder.mht", "a failed write is not recorded as saved: " & OutPutFileName)
     End Sub
 
     Public Sub PresetSaveZippedHoldsTheReport()
@@ -70,5 +84,25 @@ Module RecorderTests
         Check(mail.Contains("To: help@example.org") AndAlso mail.Contains("Subject: Steps"), "the mail reaches the server")
         Check(mail.Contains("filename=Steps.mht"), "the report is attached")
         Check(Not File.Exists(Path.Combine(Environment.GetEnvironmentVariable("Temp"), "Steps.mht")), "the temp report is removed")
+    End Sub
+
+    Public Sub FailedPresetEmailReturnsToTheChooser()
+        Dim asked As Boolean
+        Dim chooser As New Timer With {.Interval = 500}
+        AddHandler chooser.Tick, Sub()
+                                     For Each frm As Form In Application.OpenForms
+                                         If TypeOf frm Is frmActionChooser Then
+                                             chooser.Stop()
+                                             asked = True
+                                             frm.Close()
+                                             Exit For
+                                         End If
+                                     Next
+                                 End Sub
+        chooser.Start()
+        ' Neither SMTP slots nor a mail client, and Mono cannot open the mail link.
+        SetArguments({"LSR.exe", "email"})
+        FinishRecording()
+        Check(asked, "the chooser asks instead of taking the preset action again")
     End Sub
 End Module
