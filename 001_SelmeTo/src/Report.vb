@@ -115,7 +115,7 @@ Public Class Report : Inherits System.Windows.Forms.Form
     End Sub
     ''' <summary>
     ''' Returns the account's first mail value. It returns "" for no match, for more than one match,
-    ''' or for any exception, including an account with no mail attribute.
+    ''' for an account with no mail attribute, or for any exception.
     ''' </summary>
     Function GetEmailFromActDir(ByVal strUserName As String) As String
         GetEmailFromActDir = ""
@@ -150,12 +150,12 @@ Public Class Report : Inherits System.Windows.Forms.Form
                     GetEmailFromActDir = ""
                 ' More than one matching account is treated as ambiguous and yields no address.
                 Case Is > 1
-                    Return ""
+                    GetEmailFromActDir = ""
                 Case 1
                     sr = searchResults(0)
                     resultProps = sr.Properties
                     propVals = resultProps.Item("mail")
-                    GetEmailFromActDir = propVals(0).ToString
+                    If propVals.Count > 0 Then GetEmailFromActDir = propVals(0).ToString
             End Select
             rootDSE.Dispose()
             dirEntry.Dispose()

@@ -16,6 +16,7 @@ Public Class frmChat
         ' Runs even when the notice fails, so the module's reference never points to a closed
         ' form.
         ModMain.frmChatWindow = Nothing
+        RemoveHandler ModMain.languageObject.CultureInfoChanged, AddressOf p
     End Sub
 
     Private Sub frmChat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

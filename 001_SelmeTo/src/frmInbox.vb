@@ -6,7 +6,7 @@ Public Class frmInbox
 
     Private Sub frmInbox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = Icon.FromHandle(My.Resources.Message.GetHicon())
+            Me.Icon = MainIcon
             treeFolders.ExpandAll()
             If CInt(Settings.SystemSettings(PARAMETER.USERSUBMITALLOWED)) <> 1 Then
                 cmsTickets.Items.RemoveAt(3)
@@ -28,6 +28,7 @@ Public Class frmInbox
 
     Private Sub frmInbox_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         frmMSG = Nothing
+        RemoveHandler languageObject.CultureInfoChanged, AddressOf Me.LanguageObject_CultureInfoChanged
     End Sub
 
 #Region "Folder Selection"
@@ -78,28 +79,31 @@ Public Class frmInbox
         lstMessages.BeginUpdate()
         Try
             Dim xmlMsg As New XmlDocument
-            ' One unreadable file or missing element ends the loop there. Items already added
-            ' stay, and EndUpdate still runs.
+            ' One unreadable file or missing element ends that file's row there, and the loop goes
+            ' on with the next file. A missing folder ends the list, and EndUpdate still runs.
             For Each file As String In IO.Directory.GetFiles(SystemCmds.ExpandEnvironment(MsgPath))
-                xmlMsg.Load(file)
-                Dim temp As XmlNodeList = xmlMsg.GetElementsByTagName("Message")
-                ' Each file needs a Message element with From, Received, ID and Subject. The item
-                ' Tag keeps the file path, and the ID goes on the Received sub-item's Tag.
-                With lstMessages.Items.Add(HttpUtility.UrlDecode(temp(0)("From").InnerText))
-                    .Tag = file
-                    ' Received holds a Windows file time, in ticks of 100 nanoseconds since 1601,
-                    ' shown here in local time.
-                    .SubItems.Add(Date.FromFileTime(CLng(HttpUtility.UrlDecode(temp(0).Item("Received").InnerText))).ToString).Tag = HttpUtility.UrlDecode(temp(0).Item("ID").InnerText)
-                    .SubItems.Add(HttpUtility.UrlDecode(temp(0).Item("Subject").InnerText))
-                    ' Status is optional and is used as stored, without URL decoding. Otherwise
-                    ' the folder default fills the column.
-                    If temp(0).Item("Status") IsNot Nothing Then
-                        .SubItems.Add(temp(0).Item("Status").InnerText)
-                    Else
-                        .SubItems.Add(StatusName)
-                    End If
-                End With
-                temp = Nothing
+                Try
+                    xmlMsg.Load(file)
+                    Dim temp As XmlNodeList = xmlMsg.GetElementsByTagName("Message")
+                    ' Each file needs a Message element with From, Received, ID and Subject. The item
+                    ' Tag keeps the file path, and the ID goes on the Received sub-item's Tag.
+                    With lstMessages.Items.Add(HttpUtility.UrlDecode(temp(0)("From").InnerText))
+                        .Tag = file
+                        ' Received holds a Windows file time, in ticks of 100 nanoseconds since 1601,
+                        ' shown here in local time.
+                        .SubItems.Add(Date.FromFileTime(CLng(HttpUtility.UrlDecode(temp(0).Item("Received").InnerText))).ToString).Tag = HttpUtility.UrlDecode(temp(0).Item("ID").InnerText)
+                        .SubItems.Add(HttpUtility.UrlDecode(temp(0).Item("Subject").InnerText))
+                        ' Status is optional and is used as stored, without URL decoding. Otherwise
+                        ' the folder default fills the column.
+                        If temp(0).Item("Status") IsNot Nothing Then
+                            .SubItems.Add(temp(0).Item("Status").InnerText)
+                        Else
+                            .SubItems.Add(StatusName)
+                        End If
+                    End With
+                    temp = Nothing
+                Catch
+                End Try
             Next
             xmlMsg = Nothing
         Catch ex As Exception
@@ -128,6 +132,7 @@ Public Class frmInbox
                         pnlTicket.Visible = False
                         pnlMessage.Visible = True
                         pnlMessage.BringToFront()
+                        If pnlMessage.Controls.Count > 0 Then pnlMessage.Controls(0).Dispose()
                         pnlMessage.Controls.Clear()
                         Dim msg As New ucMessage
                         pnlMessage.Controls.Add(msg)
@@ -154,6 +159,7 @@ Public Class frmInbox
                         pnlMessage.Visible = False
                         pnlTicket.Visible = True
                         pnlTicket.BringToFront()
+                        If pnlTicket.Controls.Count > 0 Then pnlTicket.Controls(0).Dispose()
                         pnlTicket.Controls.Clear()
                         Dim xmlMsg As New XmlDocument
                         xmlMsg.Load(lstMessages.SelectedItems(0).Tag.ToString)
@@ -168,8 +174,8 @@ Public Class frmInbox
                             .TicketID = CInt(parent.Item("ID").InnerText)
                             .Subject = HttpUtility.UrlDecode(parent.Item("Subject").InnerText)
                             .From = HttpUtility.UrlDecode(parent.Item("From").InnerText)
-                            ' Converted as UTC here, while the list column shows local time.
-                            .Received = Date.FromFileTimeUtc(CLng(HttpUtility.UrlDecode(parent.Item("Received").InnerText))).ToString
+                            ' In local time, as in the list column.
+                            .Received = Date.FromFileTime(CLng(HttpUtility.UrlDecode(parent.Item("Received").InnerText))).ToString
                             .Body = HttpUtility.UrlDecode(parent.Item("Body").InnerText)
                             AddHandler .CommentAdded, AddressOf ucServiceTicket_CommentAdded
                         End With
@@ -323,14 +329,15 @@ Public Class frmInbox
             result = RLTSvc.MessageFromTray(ConsoleNumber, CMD.MSG_RESPONDED, args).ToString
             If result = "ERROR" Or result Is Nothing Then Exit Sub
         Catch ex As Exception
+            Exit Sub
         Finally
 
             result = Nothing
             i = Nothing
             msg = Nothing
         End Try
-        ' Reached when the reply is not ERROR or when the call threw; an ERROR reply leaves the
-        ' message shown.
+        ' Reached when the reply is not ERROR; an ERROR reply or a failed call leaves the message
+        ' shown.
         pnlMessage.Controls.Clear()
     End Sub
 
