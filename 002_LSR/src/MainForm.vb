@@ -31,7 +31,7 @@ Public Class MainForm
         If LastCapture IsNot Nothing AndAlso doImagesMatch(Capture, LastCapture) Then Return
         ' ResizeImage disposes the capture, so a copy is kept for the next comparison.
         LastCapture = New Bitmap(Capture)
-        Frames.Add(New Frame With {.Time = Now, .Image = ConvertBitmapToPNG(ResizeImage(Capture, 1024, 768, True))})
+        Frames.Add(New Frame With {.Time = Now, .Image = ConvertBitmapToJPEG(ResizeImage(Capture, 1024, 768, True))})
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnStop.Click

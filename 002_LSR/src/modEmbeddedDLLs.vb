@@ -2,7 +2,7 @@ Imports System.Reflection
 Module modEmbeddedDLLs
     Public Resources As ArrayList
 
-    Public Sub IntiEmbeddedDllHandler()
+    Public Sub InitEmbeddedDllHandler()
         ' Resource names are read once, and later lookups match against this list.
         Resources = New ArrayList(Assembly.GetExecutingAssembly.GetManifestResourceNames())
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CurrentDomain_AssemblyResolve

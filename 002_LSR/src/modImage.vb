@@ -2,12 +2,12 @@ Imports System.Drawing.Imaging
 Imports System.IO
 Module modImage
     ''' <summary>
-    ''' Despite the name, encodes JPEG at quality 50 and returns the bytes.
+    ''' Encodes the bitmap as JPEG at quality 50 and returns the bytes.
     ''' </summary>
-    Public Function ConvertBitmapToPNG(ByVal bmp As Bitmap) As Byte()
-        Dim jgpEncoder As Imaging.EncoderParameters = New Imaging.EncoderParameters(1)
+    Public Function ConvertBitmapToJPEG(ByVal bmp As Bitmap) As Byte()
+        Dim jpgParameters As Imaging.EncoderParameters = New Imaging.EncoderParameters(1)
 
-        jgpEncoder.Param(0) = New Imaging.EncoderParameter( _
+        jpgParameters.Param(0) = New Imaging.EncoderParameter( _
          Imaging.Encoder.Quality, 50L)
 
         Dim jpgInfo As Imaging.ImageCodecInfo = GetEncoderInfo("image/jpeg")
@@ -15,7 +15,7 @@ Module modImage
         Dim file_stream As New MemoryStream()
 
         ' Save to the stream.
-        bmp.Save(file_stream, jpgInfo, jgpEncoder)
+        bmp.Save(file_stream, jpgInfo, jpgParameters)
 
         Dim arr(file_stream.Length - 1) As Byte
 
@@ -25,7 +25,7 @@ Module modImage
         file_stream.Close()
         file_stream.Dispose()
         jpgInfo = Nothing
-        jgpEncoder = Nothing
+        jpgParameters = Nothing
 
         Return arr
     End Function
@@ -77,12 +77,12 @@ Module modImage
             bytImg1 = IMGConv.ConvertTo(bmp1, bytImg2.GetType)
             bytImg2 = IMGConv.ConvertTo(bmp2, bytImg1.GetType)
 
-            Dim SHA256ManagedString As New System.Security.Cryptography.SHA256Managed
-            Dim SHA256ManagedString1 As Byte() = SHA256ManagedString.ComputeHash(bytImg1)
-            Dim SHA256ManagedString2 As Byte() = SHA256ManagedString.ComputeHash(bytImg2)
+            Dim sha256 As New System.Security.Cryptography.SHA256Managed
+            Dim hash1 As Byte() = sha256.ComputeHash(bytImg1)
+            Dim hash2 As Byte() = sha256.ComputeHash(bytImg2)
             i = 0
-            While i < SHA256ManagedString1.Length AndAlso i < SHA256ManagedString2.Length
-                If SHA256ManagedString1(i) <> SHA256ManagedString2(i) Then
+            While i < hash1.Length AndAlso i < hash2.Length
+                If hash1(i) <> hash2(i) Then
                     Return False
                 End If
                 i += 1

@@ -9,7 +9,7 @@ Module modMain
     <STAThread()> _
     Public Sub Main()
         ' SharpZipLib is embedded, so the handler must be in place before ZipFile is reached.
-        IntiEmbeddedDllHandler()
+        InitEmbeddedDllHandler()
         SetArguments(Environment.GetCommandLineArgs())
         Application.EnableVisualStyles()
         Application.Run(MainForm)

@@ -16,7 +16,7 @@ Module RecorderTests
     End Function
 
     Public Sub CaptureEqualToLastFrameAddsNone()
-        IntiEmbeddedDllHandler()
+        InitEmbeddedDllHandler()
         Directory.CreateDirectory(Dir)
         Dim recorder As New MainForm
         recorder.AddFrame(Solid(Color.Red))
