@@ -6,16 +6,14 @@ Module ModCapture
 
     Public Function DoCapture() As Bitmap
         ' Sends key presses and releases to take a screen capture through the clipboard.
-        keybd_event(17, 29, 1, 0)
-        keybd_event(44, 42, 1, 0)
-        keybd_event(17, 29, 3, 0)
-        keybd_event(44, 42, 3, 0)
+        keybd_event(Keys.ControlKey, 29, 1, 0)
+        keybd_event(Keys.PrintScreen, 42, 1, 0)
+        keybd_event(Keys.ControlKey, 29, 3, 0)
+        keybd_event(Keys.PrintScreen, 42, 3, 0)
         ' Gives the system time to put the capture on the clipboard before reading it. The result
         ' is Nothing when no bitmap is there.
         Application.DoEvents()
         Threading.Thread.Sleep(100)
-        Dim cliptofile As Bitmap
-        cliptofile = Clipboard.GetData("Bitmap")
-        Return cliptofile
+        Return Clipboard.GetData("Bitmap")
     End Function
 End Module

@@ -9,8 +9,8 @@ Module modActions
     Public Sub FinishRecording()
         ' A preset action in Arguments(1) skips the chooser dialog; an empty one lets the user
         ' pick.
-        Dim action As String = Arguments(1).ToString
-        If Arguments(1).ToString = "" Then
+        Dim action As String = Arguments(1)
+        If Arguments(1) = "" Then
             Dim nFrm As New frmActionChooser()
             nFrm.ShowDialog(MainForm)
             action = nFrm.Action
@@ -53,7 +53,7 @@ Module modActions
         WriteFile(report, FileName)
         Dim p As Process
         Dim si As New ProcessStartInfo(Environment.ExpandEnvironmentVariables(FileName))
-        si.UseShellExecute = TRUE
+        si.UseShellExecute = True
         ' The call can return Nothing when no new process is started, so the wait is skipped then.
         p = Process.Start(si)
         If p IsNot Nothing Then
@@ -66,7 +66,7 @@ Module modActions
 
         WriteFile(report, FileName)
         ' When zipping is on, FileName becomes the .zip path and that file is sent.
-        If Arguments(11) = TRUE Then
+        If Arguments(11) = True Then
             FileName = ZipFile(FileName)
         End If
 
@@ -83,7 +83,7 @@ Module modActions
             End If
             Dim mSMTP As New SmtpClient(Server, Port)
             ' The MailMessage argument order is From, To, Subject, Body.
-            Dim oMessage As New MailMessage(Arguments(14), Arguments(3).ToString, Arguments(4).ToString, Arguments(5).ToString)
+            Dim oMessage As New MailMessage(Arguments(14), Arguments(3), Arguments(4), Arguments(5))
             Dim oAttachment As New Attachment(Environment.ExpandEnvironmentVariables(FileName))
             oMessage.Attachments.Add(oAttachment)
             mSMTP.Send(oMessage)
@@ -104,18 +104,18 @@ Module modActions
                 If EmailApp IsNot Nothing Then
                     Dim EmailMessage As Object = EmailApp.CreateItem(0)
                     With EmailMessage
-                        .To = Arguments(3).ToString
-                        .Subject = Arguments(4).ToString
-                        .Body = Arguments(5).ToString
+                        .To = Arguments(3)
+                        .Subject = Arguments(4)
+                        .Body = Arguments(5)
                         .Attachments.Add(Environment.ExpandEnvironmentVariables(FileName), 1)
                     End With
                     ' Shows the message for the user to send rather than sending it.
                     EmailMessage.Display()
                 Else
                     ' Open the URL
-                    Dim info As New ProcessStartInfo("mailto:" & Uri.EscapeUriString(Arguments(3).ToString) & _
-                                                     "?Subject=" & Uri.EscapeUriString(Arguments(4).ToString) & _
-                                                     "&Message=" & Uri.EscapeUriString(Arguments(5).ToString & " Recorded Steps in file " & FileName) & _
+                    Dim info As New ProcessStartInfo("mailto:" & Uri.EscapeUriString(Arguments(3)) & _
+                                                     "?Subject=" & Uri.EscapeUriString(Arguments(4)) & _
+                                                     "&Message=" & Uri.EscapeUriString(Arguments(5) & " Recorded Steps in file " & FileName) & _
                                                      "&Attachment=" & Uri.EscapeUriString(Environment.ExpandEnvironmentVariables(FileName)))
 
                     info.UseShellExecute = True
@@ -135,11 +135,11 @@ Module modActions
     End Sub
 
     Sub SaveFile(ByRef report As String)
-        Dim FileName As String = Arguments(8).ToString
+        Dim FileName As String = Arguments(8)
         ' A preset name in Arguments(8) skips the dialog.
         If FileName = "" Then
             Dim sFrm As New SaveFileDialog()
-            If Arguments(11) = TRUE Then
+            If Arguments(11) = True Then
                 sFrm.Filter = "ZipFiles (*.zip)|*.zip"
             Else
                 sFrm.Filter = "HTML Archive (*.mht)|*.mht"
@@ -152,7 +152,7 @@ Module modActions
             Return
         End If
         If System.IO.File.Exists(Environment.ExpandEnvironmentVariables("%Temp%\Steps.mht")) Then System.IO.File.Delete(Environment.ExpandEnvironmentVariables("%Temp%\Steps.mht"))
-        If Arguments(11) = TRUE Then
+        If Arguments(11) = True Then
             ' Forces a .zip extension on the chosen name. An existing target is deleted first
             ' because File.Copy without overwrite throws when the target exists.
             FileName = IO.Path.Combine(IO.Path.GetDirectoryName(Environment.ExpandEnvironmentVariables(FileName)), IO.Path.GetFileNameWithoutExtension(FileName) & ".zip")

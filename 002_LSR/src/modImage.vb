@@ -91,7 +91,7 @@ Module modImage
             System.Windows.Forms.MessageBox.Show(ex.Message)
             Return False
         End Try
-        Return TRUE
+        Return True
     End Function
 
     Private Function GetEncoderInfo(ByVal mimeType As String) As ImageCodecInfo
