@@ -54,12 +54,12 @@ Module ModMain
         Dim menu As New ContextMenuStrip
         Dim items As New List(Of String) From {"Messages and Tickets", "Chat"}
         If CInt(SystemSettings(PARAMETER.USERSUBMITALLOWED)) = 1 Then items.Insert(0, "New Service Ticket")
-        If CBool(SystemSettings(23)) AndAlso CMENU <> "" Then items.Add(CMENU)
-        If Not CBool(SystemSettings(46)) Then items.Add("Exit")
+        If CBool(SystemSettings(ServiceSettings.ShowCustom)) AndAlso CMENU <> "" Then items.Add(CMENU)
+        If Not CBool(SystemSettings(ServiceSettings.NoExit)) Then items.Add("Exit")
         For Each item As String In items
             menu.Items.Add(New ToolStripMenuItem(item, Nothing, AddressOf DoCustomCommand, item))
         Next
-        TrayIcon = New NotifyIcon With {.Icon = MainIcon, .Text = SystemSettings(17), .ContextMenuStrip = menu, .Visible = True}
+        TrayIcon = New NotifyIcon With {.Icon = MainIcon, .Text = SystemSettings(ServiceSettings.TrayText), .ContextMenuStrip = menu, .Visible = True}
     End Sub
 
     ''' <summary>
@@ -100,7 +100,7 @@ Module ModMain
     ''' </summary>
     Private Sub SendTicket(ByVal frm As Report)
         Dim attachment As String = ""
-        If frm.tbMain.Tag.ToString = "1" Then attachment = SystemCmds.ExpandEnvironment(SystemSettings(6).ToString & "\ltss-" & ConsoleNumber & ".jpg")
+        If frm.tbMain.Tag.ToString = "1" Then attachment = SystemCmds.ExpandEnvironment(SystemSettings(ServiceSettings.TempDir).ToString & "\ltss-" & ConsoleNumber & ".jpg")
         If frm.tbMain.Tag.ToString = "2" Then attachment = SystemCmds.ExpandEnvironment("%windir%\Temp\LTSteps.mht")
         Dim importance As String = "Normal"
         For Each level As ToolStripMenuItem In frm.btnImportance.DropDownItems

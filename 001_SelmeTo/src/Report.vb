@@ -15,7 +15,7 @@ Public Class Report : Inherits System.Windows.Forms.Form
 
 
         Try
-            Me.Text = SystemSettings(42).ToString
+            Me.Text = SystemSettings(ServiceSettings.ServiceTicketTitle).ToString
 
         Catch
         End Try
@@ -28,17 +28,17 @@ Public Class Report : Inherits System.Windows.Forms.Form
         Try
             ' A missing or unparsable setting leaves EmailVerify False, and Send then skips the
             ' address check.
-            EmailVerify = CBool(SystemSettings(37).ToString)
+            EmailVerify = CBool(SystemSettings(ServiceSettings.VerifyLookupEmail).ToString)
         Catch
 
         End Try
         Try
-            Me.lblFromLabel.Text = SystemSettings(38).ToString
+            Me.lblFromLabel.Text = SystemSettings(ServiceSettings.TicketFromName).ToString
         Catch
 
         End Try
         Try
-            Me.lblSubjectLabel.Text = SystemSettings(39).ToString
+            Me.lblSubjectLabel.Text = SystemSettings(ServiceSettings.TicketSubjectName).ToString
         Catch
 
         End Try

@@ -1,7 +1,7 @@
 Module ScreenCapture
     ''' <summary>
-    ''' Saves the desktop as "ltss-" &amp; c &amp; ".jpg" in the TempDir folder, SystemSettings(6),
-    ''' after environment variables are expanded. Errors are logged and never thrown to the caller.
+    ''' Saves the desktop as "ltss-" &amp; c &amp; ".jpg" in the TempDir setting's folder, after
+    ''' environment variables are expanded. Errors are logged and never thrown to the caller.
     ''' </summary>
     Public Sub CaptureScreen(ByVal c As String)
         Try
@@ -51,16 +51,16 @@ Module ScreenCapture
                     ' The quality scale runs from 0 to 100. CLng picks the Long overload that the
                     ' Quality parameter expects.
                     myEncoderParameters.Param(0) = New Imaging.EncoderParameter(Imaging.Encoder.Quality, CLng(50))
-                    Dim jgpEncoder As Imaging.ImageCodecInfo = GetEncoderInfo("image/jpeg")
+                    Dim jpgEncoder As Imaging.ImageCodecInfo = GetEncoderInfo("image/jpeg")
 
                     ' A file left by an earlier capture with the same c is removed before Save
                     ' writes the new one.
-                    If System.IO.File.Exists(SystemCmds.ExpandEnvironment(Settings.SystemSettings(6).ToString() & "\ltss-" & c & ".jpg")) Then System.IO.File.Delete(SystemCmds.ExpandEnvironment(Settings.SystemSettings(6).ToString() & "\ltss-" & c & ".jpg"))
+                    If System.IO.File.Exists(SystemCmds.ExpandEnvironment(Settings.SystemSettings(ServiceSettings.TempDir).ToString() & "\ltss-" & c & ".jpg")) Then System.IO.File.Delete(SystemCmds.ExpandEnvironment(Settings.SystemSettings(ServiceSettings.TempDir).ToString() & "\ltss-" & c & ".jpg"))
 
-                    data.Save(SystemCmds.ExpandEnvironment(Settings.SystemSettings(6).ToString() & "\ltss-" & c & ".jpg"), jgpEncoder, myEncoderParameters)
+                    data.Save(SystemCmds.ExpandEnvironment(Settings.SystemSettings(ServiceSettings.TempDir).ToString() & "\ltss-" & c & ".jpg"), jpgEncoder, myEncoderParameters)
                     data.Dispose()
                     data = Nothing
-                    jgpEncoder = Nothing
+                    jpgEncoder = Nothing
                     myEncoderParameters.Dispose()
                     myEncoderParameters = Nothing
                 Else

@@ -24,7 +24,7 @@ Public Class frmChat
 
 
             Me.Icon = ModMain.MainIcon
-            Me.Text = Settings.SystemSettings(45).ToString
+            Me.Text = Settings.SystemSettings(ServiceSettings.ChatTitle).ToString
 
             ' Defaults apply when no value is stored: timestamps off, emoticons on.
             m_ShowTimestamps = CType(ModMain.RegTech.GetValue("ShowChatTimeStamps", False), System.Boolean)
