@@ -16,7 +16,7 @@ Public Class frmChat
         ' Runs even when the notice fails, so the module's reference never points to a closed
         ' form.
         ModMain.frmChatWindow = Nothing
-        RemoveHandler ModMain.languageObject.CultureInfoChanged, AddressOf p
+        RemoveHandler ModMain.languageObject.CultureInfoChanged, AddressOf LanguageObject_CultureInfoChanged
     End Sub
 
     Private Sub frmChat_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -41,7 +41,7 @@ Public Class frmChat
 
                 ' Text is localized again whenever the culture changes.
                 AddHandler ModMain.languageObject.CultureInfoChanged, _
-                AddressOf p
+                AddressOf LanguageObject_CultureInfoChanged
 
                 ' get focus
                 UctxtInput.Focus()
@@ -107,7 +107,7 @@ Public Class frmChat
         txtTechTalk.ScrollToCaret()
     End Sub
 
-    Private Sub p()
+    Private Sub LanguageObject_CultureInfoChanged()
         ModMain.languageObject.SmartReplaceAllObjectTextRecursively( _
         Me, True, True, True, True, True, True, True)
     End Sub
