@@ -100,7 +100,7 @@ Public Class Report : Inherits System.Windows.Forms.Form
             Me.btnScreenShot.Text = "Steps Attached"
             ' tbMain.Tag holds the screenshot state: 0 none, 1 captured, 2 steps file present. It
             ' is compared through ToString because the designer stores it as an integer.
-            DirectCast(Me.tbMain, ToolStrip).Tag = 2
+            Me.tbMain.Tag = 2
         End If
         Try
             ' This runs after every text above is set, so those texts are passed through it too.
@@ -166,7 +166,6 @@ Public Class Report : Inherits System.Windows.Forms.Form
             resultProps = Nothing
             propVals = Nothing
         Catch ex As Exception
-            Dim Problem As String = ex.Message
             GetEmailFromActDir = ""
         End Try
     End Function
@@ -329,8 +328,8 @@ Public Class Report : Inherits System.Windows.Forms.Form
 
     Private Sub btnScreenShot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScreenShot.Click
         ' A steps file is attached, so the button does nothing.
-        If DirectCast(Me.tbMain, ToolStrip).Tag.ToString = "2" Then Exit Sub
-        If DirectCast(Me.tbMain, ToolStrip).Tag.ToString <> "1" Then 'Screen Not Captured yet
+        If Me.tbMain.Tag.ToString = "2" Then Exit Sub
+        If Me.tbMain.Tag.ToString <> "1" Then 'Screen Not Captured yet
             ' The dialog is minimised and about one second is allowed for repainting, so the
             ' capture does not show it.
             Me.WindowState = FormWindowState.Minimized
@@ -341,15 +340,15 @@ Public Class Report : Inherits System.Windows.Forms.Form
             Application.DoEvents()
             Try
                 ' A failed send is ignored. The state still becomes "captured".
-                rLTSVC.SendScreenShot("0-" & ConsoleNumber)
+                RLTSVC.SendScreenShot("0-" & ConsoleNumber)
             Catch
             End Try
             Me.WindowState = FormWindowState.Normal
-            DirectCast(Me.tbMain, ToolStrip).Tag = 1
+            Me.tbMain.Tag = 1
             Me.btnScreenShot.Text = "Remove Screenshot"
         Else 'Screen is already captured
             ' Removal only resets the tag and the button text.
-            DirectCast(Me.tbMain, ToolStrip).Tag = 0
+            Me.tbMain.Tag = 0
             Me.btnScreenShot.Text = "Attach Screenshot"
         End If
 

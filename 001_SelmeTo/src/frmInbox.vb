@@ -84,24 +84,24 @@ Public Class frmInbox
             For Each file As String In IO.Directory.GetFiles(SystemCmds.ExpandEnvironment(MsgPath))
                 Try
                     xmlMsg.Load(file)
-                    Dim temp As XmlNodeList = xmlMsg.GetElementsByTagName("Message")
+                    Dim messageNodes As XmlNodeList = xmlMsg.GetElementsByTagName("Message")
                     ' Each file needs a Message element with From, Received, ID and Subject. The item
                     ' Tag keeps the file path, and the ID goes on the Received sub-item's Tag.
-                    With lstMessages.Items.Add(HttpUtility.UrlDecode(temp(0)("From").InnerText))
+                    With lstMessages.Items.Add(HttpUtility.UrlDecode(messageNodes(0)("From").InnerText))
                         .Tag = file
                         ' Received holds a Windows file time, in ticks of 100 nanoseconds since 1601,
                         ' shown here in local time.
-                        .SubItems.Add(Date.FromFileTime(CLng(HttpUtility.UrlDecode(temp(0).Item("Received").InnerText))).ToString).Tag = HttpUtility.UrlDecode(temp(0).Item("ID").InnerText)
-                        .SubItems.Add(HttpUtility.UrlDecode(temp(0).Item("Subject").InnerText))
+                        .SubItems.Add(Date.FromFileTime(CLng(HttpUtility.UrlDecode(messageNodes(0).Item("Received").InnerText))).ToString).Tag = HttpUtility.UrlDecode(messageNodes(0).Item("ID").InnerText)
+                        .SubItems.Add(HttpUtility.UrlDecode(messageNodes(0).Item("Subject").InnerText))
                         ' Status is optional and is used as stored, without URL decoding. Otherwise
                         ' the folder default fills the column.
-                        If temp(0).Item("Status") IsNot Nothing Then
-                            .SubItems.Add(temp(0).Item("Status").InnerText)
+                        If messageNodes(0).Item("Status") IsNot Nothing Then
+                            .SubItems.Add(messageNodes(0).Item("Status").InnerText)
                         Else
                             .SubItems.Add(StatusName)
                         End If
                     End With
-                    temp = Nothing
+                    messageNodes = Nothing
                 Catch
                 End Try
             Next
@@ -200,21 +200,21 @@ Public Class frmInbox
                 ' same command a plain status request.
                 args(0) = lstMessages.SelectedItems(0).SubItems(1).Tag.ToString
                 args(1) = ""
-                args(2) = Uri.EscapeDataString(Windows.Forms.SystemInformation.UserName).ToString
-                Dim result As String = RLTSvc.MessageFromTray(ConsoleNumber, CMD.TICKET_REQ_UPDATES, args).ToString
+                args(2) = Uri.EscapeDataString(Windows.Forms.SystemInformation.UserName)
+                Dim result As String = RLTSVC.MessageFromTray(ConsoleNumber, CMD.TICKET_REQ_UPDATES, args).ToString
                 If result = "ERROR" Or result Is Nothing Then Exit Sub
                 ' The reply holds the URL-encoded status, then "<DIL>", then the URL-encoded
                 ' subject, which fill the Status and Subject columns.
-                Dim arys() As String = Split(result, "<DIL>", -1, CompareMethod.Text)
+                Dim statusAndSubject() As String = Split(result, "<DIL>", -1, CompareMethod.Text)
                 ' An empty status drops the row from the list only; the next refresh reads the
                 ' folder again.
-                If arys(0) = String.Empty Then
+                If statusAndSubject(0) = String.Empty Then
                     lstMessages.SelectedItems(0).Remove()
                     Exit Sub
                 End If
-                lstMessages.SelectedItems(0).SubItems(3).Text = HttpUtility.UrlDecode(arys(0))
-                lstMessages.SelectedItems(0).SubItems(2).Text = HttpUtility.UrlDecode(arys(1))
-                arys = Nothing
+                lstMessages.SelectedItems(0).SubItems(3).Text = HttpUtility.UrlDecode(statusAndSubject(0))
+                lstMessages.SelectedItems(0).SubItems(2).Text = HttpUtility.UrlDecode(statusAndSubject(1))
+                statusAndSubject = Nothing
                 lstMessages_MouseUp(Nothing, New MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
             End If
         Catch ex As Exception
@@ -254,10 +254,10 @@ Public Class frmInbox
                         args(0) = itm.SubItems(1).Tag.ToString
                         args(6) = "1"
                         args(7) = Uri.EscapeDataString(Windows.Forms.SystemInformation.UserName)
-                        RLTSvc.MessageFromTray(ConsoleNumber, CMD.MSG_RESPONDED, args)
+                        RLTSVC.MessageFromTray(ConsoleNumber, CMD.MSG_RESPONDED, args)
                     End If
                     If treeFolders.SelectedNode.Text <> "Inbox" Then
-                        RLTSvc.MessageFromTray(ConsoleNumber, CMD.MSG_DELETE, itm.Tag.ToString)
+                        RLTSVC.MessageFromTray(ConsoleNumber, CMD.MSG_DELETE, itm.Tag.ToString)
                     End If
                 Next
                 treeFolders_AfterSelect(Nothing, Nothing)
@@ -292,11 +292,11 @@ Public Class frmInbox
             If comment.Length > 30000 Then comment = comment.Substring(0, 30000)
             args(1) = Uri.EscapeDataString(comment)
             args(2) = Uri.EscapeDataString(Windows.Forms.SystemInformation.UserName)
-            Dim result As String = RLTSvc.MessageFromTray(ConsoleNumber, CMD.TICKET_REQ_UPDATES, args).ToString
-            Dim arys() As String
-            arys = Split(result, "<DIL>", -1, CompareMethod.Text)
-            lstMessages.SelectedItems(0).SubItems(3).Text = HttpUtility.UrlDecode(arys(0))
-            lstMessages.SelectedItems(0).SubItems(2).Text = HttpUtility.UrlDecode(arys(1))
+            Dim result As String = RLTSVC.MessageFromTray(ConsoleNumber, CMD.TICKET_REQ_UPDATES, args).ToString
+            Dim statusAndSubject() As String
+            statusAndSubject = Split(result, "<DIL>", -1, CompareMethod.Text)
+            lstMessages.SelectedItems(0).SubItems(3).Text = HttpUtility.UrlDecode(statusAndSubject(0))
+            lstMessages.SelectedItems(0).SubItems(2).Text = HttpUtility.UrlDecode(statusAndSubject(1))
             result = Nothing
             lstMessages_MouseUp(Nothing, New MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, 0, 0, 0))
         Catch ex As Exception
@@ -326,7 +326,7 @@ Public Class frmInbox
         args(7) = Uri.EscapeDataString(Windows.Forms.SystemInformation.UserName)
         Dim result As String = ""
         Try
-            result = RLTSvc.MessageFromTray(ConsoleNumber, CMD.MSG_RESPONDED, args).ToString
+            result = RLTSVC.MessageFromTray(ConsoleNumber, CMD.MSG_RESPONDED, args).ToString
             If result = "ERROR" Or result Is Nothing Then Exit Sub
         Catch ex As Exception
             Exit Sub
